@@ -1,0 +1,39 @@
+' Stand-in for WMI's System.Management, a Windows service this machine lacks.
+' It answers "SELECT * FROM Class" in a scope from a folder tree: the folder named by the
+' environment variable WMI_STUB_ROOT holds <scope>/<Class>/<instance>/<Property> files, each
+' file's bytes being that property's value. No such folder or class gives an empty result.
+Namespace System.Management
+
+    Public Class ManagementObjectSearcher
+        Private ReadOnly strClassFolder As String
+
+        Public Sub New(ByVal scope As String, ByVal queryString As String)
+            Dim strClass As String = queryString.Substring(queryString.ToUpperInvariant.LastIndexOf(" FROM ") + 6).Trim
+            strClassFolder = IO.Path.Combine(If(Environment.GetEnvironmentVariable("WMI_STUB_ROOT"), ""), scope.Replace("\", "/"), strClass)
+        End Sub
+
+        Public Function [Get]() As ManagementObject()
+            If Environment.GetEnvironmentVariable("WMI_STUB_ROOT") = "" OrElse Not IO.Directory.Exists(strClassFolder) Then
+                Return New ManagementObject() {}
+            End If
+            Dim strInstances As String() = IO.Directory.GetDirectories(strClassFolder)
+            Array.Sort(strInstances, StringComparer.Ordinal)
+            Return Array.ConvertAll(strInstances, Function(strInstance) New ManagementObject(strInstance))
+        End Function
+    End Class
+
+    Public Class ManagementObject
+        Private ReadOnly strFolder As String
+
+        Friend Sub New(ByVal folder As String)
+            strFolder = folder
+        End Sub
+
+        Default Public ReadOnly Property Item(ByVal propertyName As String) As Object
+            Get
+                Return IO.File.ReadAllBytes(IO.Path.Combine(strFolder, propertyName))
+            End Get
+        End Property
+    End Class
+
+End Namespace
