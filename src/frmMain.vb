@@ -45,7 +45,7 @@ Public Class frmMain
 
         'Timezone...
         Dim timeZoneCorrection As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(DateTime.Now)
-        AddItem("timezone", timeZoneCorrection.Hours + (timeZoneCorrection.Minutes / 30))
+        AddItem("timezone", timeZoneCorrection.Hours + (timeZoneCorrection.Minutes / 60))
 
         'Resources/system information
         AddItem("uptime", GetUptime())

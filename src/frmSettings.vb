@@ -46,7 +46,7 @@ Public Class frmSettings
 
     End Sub
 
-    Private Sub numUpdateEvery_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub numUpdateEvery_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numUpdateEvery.ValueChanged
         ' dont update every less than four minutes
         If bolStarting = False And Me.numUpdateEvery.Value < 240 Then
             MsgBox("You can not update more often than every 4 minutes")
