@@ -20,9 +20,14 @@ Public Module modSigServer
         Do
             Dim ctx As HttpListenerContext = hlsServer.GetContext()
             Dim intStatus As Integer = 200
-            Dim strReply As String = HandleRequest(ctx.Request, args(1), intStatus)
+            Dim strFile As String = Path.Combine(args(1), Path.GetFileName(ctx.Request.Url.AbsolutePath))
+            Dim bufReply As Byte()
+            If ctx.Request.HttpMethod = "GET" AndAlso File.Exists(strFile) Then
+                bufReply = File.ReadAllBytes(strFile)
+            Else
+                bufReply = Encoding.UTF8.GetBytes(HandleRequest(ctx.Request, args(1), intStatus))
+            End If
             Console.WriteLine(ctx.Request.HttpMethod & " " & ctx.Request.Url.ToString & " -> " & intStatus)
-            Dim bufReply As Byte() = If(intStatus = 200 AndAlso ctx.Request.HttpMethod = "GET", File.ReadAllBytes(strReply), Encoding.UTF8.GetBytes(strReply))
             ctx.Response.StatusCode = intStatus
             ctx.Response.ContentLength64 = bufReply.Length
             ctx.Response.OutputStream.Write(bufReply, 0, bufReply.Length)
@@ -30,15 +35,9 @@ Public Module modSigServer
         Loop
     End Sub
 
-    ' Returns the reply text, or for a GET that is found the path of the file to serve.
+    ' Takes the client's post and returns the reply text; anything else is not found.
     Private Function HandleRequest(ByVal req As HttpListenerRequest, ByVal strFolder As String, ByRef intStatus As Integer) As String
-        If req.HttpMethod = "GET" Then
-            Dim strFile As String = Path.Combine(strFolder, Path.GetFileName(req.Url.AbsolutePath))
-            If File.Exists(strFile) Then Return strFile
-            intStatus = 404
-            Return "Not found"
-        End If
-        If req.Url.AbsolutePath <> "/updateSig.php" Then
+        If req.HttpMethod <> "POST" OrElse req.Url.AbsolutePath <> "/updateSig.php" Then
             intStatus = 404
             Return "Not found"
         End If

@@ -9,11 +9,12 @@ Namespace System.Management
 
         Public Sub New(ByVal scope As String, ByVal queryString As String)
             Dim strClass As String = queryString.Substring(queryString.ToUpperInvariant.LastIndexOf(" FROM ") + 6).Trim
-            strClassFolder = IO.Path.Combine(If(Environment.GetEnvironmentVariable("WMI_STUB_ROOT"), ""), scope.Replace("\", "/"), strClass)
+            Dim strRoot As String = Environment.GetEnvironmentVariable("WMI_STUB_ROOT")
+            If strRoot <> "" Then strClassFolder = IO.Path.Combine(strRoot, scope.Replace("\", "/"), strClass)
         End Sub
 
         Public Function [Get]() As ManagementObject()
-            If Environment.GetEnvironmentVariable("WMI_STUB_ROOT") = "" OrElse Not IO.Directory.Exists(strClassFolder) Then
+            If strClassFolder Is Nothing OrElse Not IO.Directory.Exists(strClassFolder) Then
                 Return New ManagementObject() {}
             End If
             Dim strInstances As String() = IO.Directory.GetDirectories(strClassFolder)
