@@ -65,6 +65,7 @@ Public Class frmMain
             AddItem("mediaTitle", niNowPlaying.GetValue("Title", ""))
             AddItem("mediaArtist", niNowPlaying.GetValue("Author", ""))
             AddItem("mediaDuration", niNowPlaying.GetValue("durationString", ""))
+            niNowPlaying.Close()
         Catch ex As Exception
             ' WMP isn't installed or its registry key doesn't exist
         End Try
@@ -75,11 +76,15 @@ Public Class frmMain
         Dim mobHD As ManagementObject
         Dim barRawSmartData As Byte()
         Dim shrHD As Short
-        For Each mobHD In mosHDTemps.Get()
-            shrHD += 1
-            barRawSmartData = mobHD("VendorSpecific")
-            AddItem("hddTemp" & shrHD, barRawSmartData.GetValue(115))
-        Next
+        Try
+            For Each mobHD In mosHDTemps.Get()
+                shrHD += 1
+                barRawSmartData = mobHD("VendorSpecific")
+                AddItem("hddTemp" & shrHD, barRawSmartData.GetValue(115))
+            Next
+        Catch ex As ManagementException
+            ' No SMART data: the WMI class is missing here or needs rights the user lacks
+        End Try
 
 
     End Sub
@@ -104,7 +109,7 @@ Public Class frmMain
         End If
 
         Dim bufLog As Byte(), strVariable As ListViewItem
-        Dim strLog As String = "password=" & EncodeBase64(EncodeBase64(txtPassword.Text)) & "&"
+        Dim strLog As String = "password=" & WebUtility.UrlEncode(EncodeBase64(EncodeBase64(txtPassword.Text))) & "&"
 
         Dim strReply As String
         ' Building log entry
@@ -118,7 +123,7 @@ Public Class frmMain
         End Try
 
         For Each strVariable In lvwData.Items
-            strLog &= strVariable.Text & "=" & strVariable.SubItems(1).Text & "&"
+            strLog &= strVariable.Text & "=" & WebUtility.UrlEncode(strVariable.SubItems(1).Text) & "&"
         Next
 
         ' Build POST data
@@ -206,24 +211,26 @@ Public Class frmMain
                 My.Settings.LastUpdate = ""
             End If
 
-            My.Settings.NetInterface = CType(frmSettings.cboNetwork.SelectedItem.ToString.Substring(0, 1), Short)
+            If frmSettings.cboNetwork.SelectedItem IsNot Nothing Then My.Settings.NetInterface = CType(frmSettings.cboNetwork.SelectedItem.ToString.Split(" "c)(0), Short)
 
             'Start on startup
             If frmSettings.chkStartOnStartup.Checked = True Then
                 My.Settings.StartOnStartup = True
-                Dim rkStoreActions As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
+                Dim rkStoreActions As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
                 With rkStoreActions
                     Dim rkLocalMachine As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
                     .OpenSubKey(rkLocalMachine, True)
                     .SetValue("DynamicSig", My.Application.Info.DirectoryPath & "\SigProgram.exe")
+                    .Close()
                 End With
             Else
                 My.Settings.StartOnStartup = False
-                Dim rkStoreActions As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
+                Dim rkStoreActions As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
                 With rkStoreActions
                     Dim rkLocalMachine As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
                     .OpenSubKey(rkLocalMachine, True)
                     .DeleteValue("DynamicSig", False)
+                    .Close()
                 End With
             End If
 

@@ -30,7 +30,7 @@ Public Class frmSettings
         ' position, so the saved choice relies on the same enumeration order.
         For iLoop = tNics.GetLowerBound(0) To tNics.GetUpperBound(0)
             Dim tNic As NetworkInterface = tNics(iLoop)
-            If tNic.OperationalStatus = OperationalStatus.Up Then
+            If tNic.OperationalStatus = OperationalStatus.Up AndAlso tNic.GetIPProperties().UnicastAddresses.Count > 0 Then
                 ' see if it has an address for us to select from
                 Dim iItem As Integer = Me.cboNetwork.Items.Add(iLoop & " - " & tNic.GetIPProperties().UnicastAddresses(0).Address.ToString() & " - " & tNic.Name & " - " & tNic.Description)
                 If iLoop = My.Settings.NetInterface Then

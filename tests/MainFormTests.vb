@@ -36,6 +36,15 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub UpdateInfoGoesOnWithoutSmartData()
+        Dim frm As New frmMain
+        frm.UpdateInfo()
+        Dim strNames = frm.lvwData.Items.Cast(Of ListViewItem).Select(Function(i) i.Text)
+        Assert.Contains("netSent", strNames)
+        Assert.DoesNotContain("hddTemp1", strNames)
+    End Sub
+
+    <Fact>
     Public Sub ResetLogEmptiesTheLog()
         Dim frm As New frmMain
         frm.AddLog("something happened")

@@ -42,13 +42,21 @@ Public Class SendTests
         Return frm
     End Function
 
+    ' The media title holds the form's own separators, which must reach the server as they are.
     <Fact>
     Public Sub UpdateNowSendsTheListToTheServer()
-        Dim frm As frmMain = NewClient("secret")
-        frm.mnuUpdateNow.PerformClick()
-        Assert.Contains("(200) Signature updated for alice", frm.txtLog.Text)
-        Dim strSent = frm.lvwData.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "=" & i.SubItems(1).Text)
-        Assert.Equal(strSent, File.ReadAllLines(Path.Combine(server.Folder, "alice.values")))
+        Const strMediaKey As String = "Software\Microsoft\MediaPlayer\CurrentMetadata"
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey(strMediaKey).SetValue("Title", "Tom & Jerry = 1+1")
+        Try
+            Dim frm As frmMain = NewClient("secret")
+            frm.mnuUpdateNow.PerformClick()
+            Assert.Contains("(200) Signature updated for alice", frm.txtLog.Text)
+            Dim strSent = frm.lvwData.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "=" & i.SubItems(1).Text)
+            Assert.Contains("mediaTitle=Tom & Jerry = 1+1", strSent)
+            Assert.Equal(strSent, File.ReadAllLines(Path.Combine(server.Folder, "alice.values")))
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(strMediaKey, False)
+        End Try
     End Sub
 
     <Fact>

@@ -16,8 +16,12 @@ Public Class SettingsTests
         Dim dlg As frmSettings = SigProgram.My.MyProject.Forms.frmSettings
         Dim handler As EventHandler = Sub() onShown(dlg)
         AddHandler dlg.Shown, handler
-        frm.mnuSettings.PerformClick()
-        RemoveHandler dlg.Shown, handler
+        Try
+            frm.mnuSettings.PerformClick()
+        Finally
+            RemoveHandler dlg.Shown, handler
+            dlg.Dispose()
+        End Try
     End Sub
 
     <Fact>
@@ -56,7 +60,7 @@ Public Class SettingsTests
             Assert.Equal(CShort(strChosen.Split(" "c)(0)), settings.NetInterface)
             Assert.True(settings.SavePassword)
             Assert.Equal(modHelper.EncodeBase64("secret"), settings.LastUpdate)
-            Assert.EndsWith("SigProgram.exe", CStr(Registry.LocalMachine.OpenSubKey(strRunKey).GetValue("DynamicSig")))
+            Assert.EndsWith("SigProgram.exe", CStr(Registry.CurrentUser.OpenSubKey(strRunKey).GetValue("DynamicSig")))
             Assert.Contains("Settings saved", frm.txtLog.Text)
         Finally
             settings.UpdateEvery = 300
@@ -64,7 +68,23 @@ Public Class SettingsTests
             settings.StartOnStartup = False
             settings.NetInterface = 0
             settings.LastUpdate = ""
-            Registry.LocalMachine.CreateSubKey(strRunKey).DeleteValue("DynamicSig", False)
+            Registry.CurrentUser.CreateSubKey(strRunKey).DeleteValue("DynamicSig", False)
+        End Try
+    End Sub
+
+    ' The saved card here is one that is not up, so the dialog selects none.
+    <Fact>
+    Public Sub OkWithNoNetworkCardChosenKeepsTheSavedOne()
+        Dim nics As NetworkInterface() = NetworkInterface.GetAllNetworkInterfaces()
+        Dim shrDown As Short = CShort(Enumerable.Range(0, nics.Length).First(Function(i) nics(i).OperationalStatus <> OperationalStatus.Up))
+        SigProgram.My.MySettings.Default.NetInterface = shrDown
+        Dim frm As frmMain = SigProgram.My.MyProject.Forms.frmMain
+        Try
+            OpenSettings(frm, Sub(dlg) dlg.cmdOK.PerformClick())
+            Assert.Equal(shrDown, SigProgram.My.MySettings.Default.NetInterface)
+            Assert.Contains("Settings saved", frm.txtLog.Text)
+        Finally
+            SigProgram.My.MySettings.Default.NetInterface = 0
         End Try
     End Sub
 

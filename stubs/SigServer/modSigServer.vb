@@ -42,7 +42,7 @@ Public Module modSigServer
             Return "Not found"
         End If
 
-        ' The body is "password=...&variable=value&...", values not URL-encoded.
+        ' The body is "password=...&variable=value&...", values URL-encoded.
         Dim strBody As String
         Using srBody As New StreamReader(req.InputStream, Encoding.UTF8)
             strBody = srBody.ReadToEnd
@@ -52,8 +52,9 @@ Public Module modSigServer
         For Each strPair As String In strBody.Split("&"c)
             Dim intEquals As Integer = strPair.IndexOf("="c)
             If intEquals < 1 Then Continue For
-            values(strPair.Substring(0, intEquals)) = strPair.Substring(intEquals + 1)
-            If strPair.Substring(0, intEquals) <> "password" Then lstStored.Add(strPair)
+            Dim strName As String = strPair.Substring(0, intEquals)
+            values(strName) = WebUtility.UrlDecode(strPair.Substring(intEquals + 1))
+            If strName <> "password" Then lstStored.Add(strName & "=" & values(strName))
         Next
 
         Dim strUsername As String = Nothing

@@ -1,7 +1,8 @@
 ' Stand-in for WMI's System.Management, a Windows service this machine lacks.
 ' It answers "SELECT * FROM Class" in a scope from a folder tree: the folder named by the
 ' environment variable WMI_STUB_ROOT holds <scope>/<Class>/<instance>/<Property> files, each
-' file's bytes being that property's value. No such folder or class gives an empty result.
+' file's bytes being that property's value. A class with no folder throws ManagementException,
+' as WMI does for a class that the machine lacks.
 Namespace System.Management
 
     Public Class ManagementObjectSearcher
@@ -15,12 +16,20 @@ Namespace System.Management
 
         Public Function [Get]() As ManagementObject()
             If strClassFolder Is Nothing OrElse Not IO.Directory.Exists(strClassFolder) Then
-                Return New ManagementObject() {}
+                Throw New ManagementException("Invalid class")
             End If
             Dim strInstances As String() = IO.Directory.GetDirectories(strClassFolder)
             Array.Sort(strInstances, StringComparer.Ordinal)
             Return Array.ConvertAll(strInstances, Function(strInstance) New ManagementObject(strInstance))
         End Function
+    End Class
+
+    Public Class ManagementException
+        Inherits SystemException
+
+        Public Sub New(ByVal message As String)
+            MyBase.New(message)
+        End Sub
     End Class
 
     Public Class ManagementObject
