@@ -28,7 +28,7 @@ Public Class SettingsTests
     Public Sub DialogShowsTheSavedSettingsAndOkStoresThem()
         Dim settings = SigProgram.My.MySettings.Default
         Dim nics As NetworkInterface() = NetworkInterface.GetAllNetworkInterfaces()
-        Dim upNics = Enumerable.Range(0, nics.Length).Where(Function(i) nics(i).OperationalStatus = OperationalStatus.Up).Select(Function(i) CStr(i)).ToList()
+        Dim upNics = Enumerable.Range(0, nics.Length).Where(Function(i) nics(i).OperationalStatus = OperationalStatus.Up AndAlso nics(i).GetIPProperties().UnicastAddresses.Count > 0).Select(Function(i) CStr(i)).ToList()
         settings.UpdateEvery = 600
         settings.SavePassword = True
         settings.StartOnStartup = True
