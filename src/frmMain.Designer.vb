@@ -34,9 +34,9 @@ Partial Class frmMain
         Me.lblCopyright = New System.Windows.Forms.Label
         Me.notIcon = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.txtPassword = New System.Windows.Forms.TextBox
-        Me.lblKey = New System.Windows.Forms.Label
+        Me.lblPassword = New System.Windows.Forms.Label
         Me.txtUsername = New System.Windows.Forms.TextBox
-        Me.lblSigServer = New System.Windows.Forms.Label
+        Me.lblUsername = New System.Windows.Forms.Label
         Me.Label1 = New System.Windows.Forms.Label
         Me.mnuMain.SuspendLayout()
         Me.SuspendLayout()
@@ -140,14 +140,14 @@ Partial Class frmMain
         Me.txtPassword.TabIndex = 21
         Me.txtPassword.UseSystemPasswordChar = True
         '
-        'lblKey
+        'lblPassword
         '
-        Me.lblKey.AutoSize = True
-        Me.lblKey.Location = New System.Drawing.Point(8, 52)
-        Me.lblKey.Name = "lblKey"
-        Me.lblKey.Size = New System.Drawing.Size(59, 13)
-        Me.lblKey.TabIndex = 20
-        Me.lblKey.Text = "Password: "
+        Me.lblPassword.AutoSize = True
+        Me.lblPassword.Location = New System.Drawing.Point(8, 52)
+        Me.lblPassword.Name = "lblPassword"
+        Me.lblPassword.Size = New System.Drawing.Size(59, 13)
+        Me.lblPassword.TabIndex = 20
+        Me.lblPassword.Text = "Password: "
         '
         'txtUsername
         '
@@ -158,14 +158,14 @@ Partial Class frmMain
         Me.txtUsername.Size = New System.Drawing.Size(460, 20)
         Me.txtUsername.TabIndex = 19
         '
-        'lblSigServer
+        'lblUsername
         '
-        Me.lblSigServer.AutoSize = True
-        Me.lblSigServer.Location = New System.Drawing.Point(9, 30)
-        Me.lblSigServer.Name = "lblSigServer"
-        Me.lblSigServer.Size = New System.Drawing.Size(58, 13)
-        Me.lblSigServer.TabIndex = 18
-        Me.lblSigServer.Text = "Username:"
+        Me.lblUsername.AutoSize = True
+        Me.lblUsername.Location = New System.Drawing.Point(9, 30)
+        Me.lblUsername.Name = "lblUsername"
+        Me.lblUsername.Size = New System.Drawing.Size(58, 13)
+        Me.lblUsername.TabIndex = 18
+        Me.lblUsername.Text = "Username:"
         '
         'Label1
         '
@@ -185,9 +185,9 @@ Partial Class frmMain
         Me.ClientSize = New System.Drawing.Size(543, 479)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.txtPassword)
-        Me.Controls.Add(Me.lblKey)
+        Me.Controls.Add(Me.lblPassword)
         Me.Controls.Add(Me.txtUsername)
-        Me.Controls.Add(Me.lblSigServer)
+        Me.Controls.Add(Me.lblUsername)
         Me.Controls.Add(Me.lblCopyright)
         Me.Controls.Add(Me.txtLog)
         Me.Controls.Add(Me.lvwData)
@@ -215,9 +215,9 @@ Partial Class frmMain
     Friend WithEvents notIcon As System.Windows.Forms.NotifyIcon
     Friend WithEvents mnuSettings As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents txtPassword As System.Windows.Forms.TextBox
-    Friend WithEvents lblKey As System.Windows.Forms.Label
+    Friend WithEvents lblPassword As System.Windows.Forms.Label
     Friend WithEvents txtUsername As System.Windows.Forms.TextBox
-    Friend WithEvents lblSigServer As System.Windows.Forms.Label
+    Friend WithEvents lblUsername As System.Windows.Forms.Label
     Friend WithEvents Label1 As System.Windows.Forms.Label
 
 End Class
