@@ -108,11 +108,10 @@ Public Class frmMain
             Exit Sub
         End If
 
-        Dim bufLog As Byte(), strVariable As ListViewItem
-        Dim strLog As String = "password=" & WebUtility.UrlEncode(EncodeBase64(EncodeBase64(txtPassword.Text))) & "&"
+        Dim bufPostData As Byte(), lviVariable As ListViewItem
+        Dim strPostData As String = "password=" & WebUtility.UrlEncode(EncodeBase64(EncodeBase64(txtPassword.Text))) & "&"
 
-        Dim strReply As String
-        ' Building log entry
+        ' Building post data
 
         Dim hwrSignature As HttpWebRequest
         Try
@@ -122,17 +121,17 @@ Public Class frmMain
             Exit Sub
         End Try
 
-        For Each strVariable In lvwData.Items
-            strLog &= strVariable.Text & "=" & WebUtility.UrlEncode(strVariable.SubItems(1).Text) & "&"
+        For Each lviVariable In lvwData.Items
+            strPostData &= lviVariable.Text & "=" & WebUtility.UrlEncode(lviVariable.SubItems(1).Text) & "&"
         Next
 
         ' Build POST data
-        bufLog = System.Text.Encoding.UTF8.GetBytes(strLog)
+        bufPostData = System.Text.Encoding.UTF8.GetBytes(strPostData)
         hwrSignature.Credentials = CredentialCache.DefaultCredentials
         hwrSignature.UserAgent = "Brirofen SigProgram " & My.Application.Info.Version.ToString
         hwrSignature.Method = "POST"
         hwrSignature.ContentType = "application/x-www-form-urlencoded"
-        hwrSignature.ContentLength = bufLog.Length
+        hwrSignature.ContentLength = bufPostData.Length
 
         Dim wsSignature As System.IO.Stream
 
@@ -145,7 +144,7 @@ Public Class frmMain
         ' OK, everything is ready. Send the request!
         Try
             wsSignature = hwrSignature.GetRequestStream()
-            wsSignature.Write(bufLog, 0, bufLog.Length)
+            wsSignature.Write(bufPostData, 0, bufPostData.Length)
             wsSignature.Close()
 
             'Get server response
