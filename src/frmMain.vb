@@ -215,19 +215,15 @@ Public Class frmMain
             'Start on startup
             If frmSettings.chkStartOnStartup.Checked = True Then
                 My.Settings.StartOnStartup = True
-                Dim rkStoreActions As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
-                With rkStoreActions
-                    Dim rkLocalMachine As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
-                    .OpenSubKey(rkLocalMachine, True)
+                Dim rkRun As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
+                With rkRun
                     .SetValue("DynamicSig", My.Application.Info.DirectoryPath & "\SigProgram.exe")
                     .Close()
                 End With
             Else
                 My.Settings.StartOnStartup = False
-                Dim rkStoreActions As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
-                With rkStoreActions
-                    Dim rkLocalMachine As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
-                    .OpenSubKey(rkLocalMachine, True)
+                Dim rkRun As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
+                With rkRun
                     .DeleteValue("DynamicSig", False)
                     .Close()
                 End With
