@@ -9,25 +9,15 @@ Module modHelper
     End Function
     Function EncodeBase64(ByVal strInput As String) As String
         ' encode password with base64
-        Dim str As String
-        Dim encodedStr As String
-        str = strInput
-
-        Dim encode As Byte() = System.Text.Encoding.UTF8.GetBytes(str)
-        encodedStr = Convert.ToBase64String(encode)
-        Return encodedStr
+        Dim encode As Byte() = System.Text.Encoding.UTF8.GetBytes(strInput)
+        Return Convert.ToBase64String(encode)
 
     End Function
     Function DecodeBase64(ByVal strInput As String) As String
         ' decode password from base64
-        Dim str As String
-        Dim encodedStr As String
-        str = strInput
-
         ' Input that is not valid Base64 throws FormatException.
-        Dim decode As Byte() = Convert.FromBase64String(str)
-        encodedStr = System.Text.Encoding.UTF8.GetString(decode)
-        Return encodedStr
+        Dim decode As Byte() = Convert.FromBase64String(strInput)
+        Return System.Text.Encoding.UTF8.GetString(decode)
 
     End Function
 End Module
